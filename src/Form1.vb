@@ -95,8 +95,10 @@ Public Class Form1
             ' defaults.
             Dim regKey As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Renterio\PhotoShareResizer")
             If regKey IsNot Nothing Then
-                languageComboBox.SelectedItem = regKey.GetValue("Language", "")
+                ' Read first: selecting the language saves it through another handle of this key,
+                ' and under Mono closing that handle closes this one too.
                 Dim savedTarget As String = regKey.GetValue("Target", "").ToString
+                languageComboBox.SelectedItem = regKey.GetValue("Language", "")
 
                 For i = 0 To targetComboBox.Items.Count - 1
                     ' Matches the text saved by targetComboBox_SelectedIndexChanged, which is the
