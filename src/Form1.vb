@@ -19,10 +19,10 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Starts with a backslash because it is appended directly to a folder path that has no
-    ''' trailing backslash.
+    ''' Starts with the directory separator because it is appended directly to a folder path that
+    ''' has no trailing separator.
     ''' </summary>
-    Public Const ResizedFolderName As String = "\resized.dir" ' folder relative to the Path to save all resized files
+    Public Shared ReadOnly ResizedFolderName As String = IO.Path.DirectorySeparatorChar & "resized.dir" ' folder relative to the Path to save all resized files
     Public Const ResizedPictureSuffix As String = ".resized" ' appended to the resized files.
 
     Private countProcessedFiles As Integer
@@ -38,7 +38,7 @@ Public Class Form1
     Private Function getSavePathname(ByVal dir As String, ByVal path As FileSystemInfo) As String
         ' Example: dir "C:\Pics" and file "a.jpg" give "C:\Pics\resized.dir\a.resized.jpg". The
         ' original extension keeps its case.
-        Return dir & ResizedFolderName & "\" & _
+        Return dir & ResizedFolderName & IO.Path.DirectorySeparatorChar & _
             path.Name.Substring(0, path.Name.Length - path.Extension.Length) & _
             currentResizedPictureSuffix & _
             path.Extension()
@@ -226,7 +226,7 @@ Public Class Form1
 
                 countProcessedFiles += 1
                 ' The folder part of the full path, e.g. "C:\Pics\a.jpg" gives "C:\Pics".
-                Dim onlyDir As String = path.FullName.Substring(0, path.FullName.LastIndexOf("\"))
+                Dim onlyDir As String = path.FullName.Substring(0, path.FullName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                 StatusBarPanel1.Text = "File#" & countProcessedFiles & _
                                        " " & path.Name & _
                                        " in " & onlyDir
