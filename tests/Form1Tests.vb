@@ -15,7 +15,7 @@ Public Class Form1Tests
 
     ''' <summary>
     ''' Shows a Form1 as Main does and runs the test on it. Then ends its worker, which never ends
-    ''' by itself, and disposes the form without the exit question that closing it would ask.
+    ''' by itself, and closes the form, which asks no exit question once it holds no worker.
     ''' </summary>
     Private Shared Sub WithForm(ByVal test As Action(Of Form1))
         Dim form As New Form1()
@@ -23,10 +23,12 @@ Public Class Form1Tests
         Try
             test(form)
         Finally
-            Dim worker As Thread = CType(GetType(Form1).GetField("threadWorker", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Thread)
+            Dim field As FieldInfo = GetType(Form1).GetField("threadWorker", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim worker As Thread = CType(field.GetValue(form), Thread)
             worker.Abort()
             worker.Join()
-            form.Dispose()
+            field.SetValue(form, Nothing)
+            form.Close()
         End Try
     End Sub
 
@@ -86,8 +88,10 @@ Public Class Form1Tests
     End Sub
 
     ''' <summary>
-    ''' Drops the folder on the form as a drop does (DragOver, then DragDrop) and waits for the
-    ''' worker's DONE line; returns the log.
+    ''' Drops the folder on the form as a drop does (DragOver, then DragDrop), waits until the
+    ''' worker has ended the batch and allows drops again, and returns the log. It waits without
+    ''' painting: the worker appends to the log from its own thread, and under Mono a paint of the
+    ''' log box at the same time can break it.
     ''' </summary>
     Private Shared Function DropFolder(ByVal form As Form1, ByVal folder As String) As String
         Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {folder}), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
@@ -95,13 +99,11 @@ Public Class Form1Tests
         GetType(Form).GetMethod("OnDragOver", flags).Invoke(form, New Object() {e})
         Assert.Equal(DragDropEffects.Move, e.Effect)
         GetType(Form).GetMethod("OnDragDrop", flags).Invoke(form, New Object() {e})
-        Dim log As TextBox = Find(Of TextBox)(form, "txtLog")
         Dim deadline As Date = Date.Now.AddSeconds(30)
-        While Not log.Text.Contains("DONE!") AndAlso Date.Now < deadline
-            Application.DoEvents()
+        While Not form.AllowDrop AndAlso Date.Now < deadline
             Thread.Sleep(20)
         End While
-        Return log.Text
+        Return Find(Of TextBox)(form, "txtLog").Text
     End Function
 
     Private Shared Function NewFolder() As String
