@@ -148,7 +148,8 @@ Public Class Form1
 
     ' GUI stuff
     Public Sub addMsg(ByVal s As String)
-        txtLog.AppendText(s & ControlChars.CrLf)
+        ' The worker calls this, and the log box is changed on the form's thread alone.
+        BeginInvoke(New Action(Of String)(AddressOf txtLog.AppendText), s & ControlChars.CrLf)
         Application.DoEvents()
     End Sub
 
@@ -187,11 +188,12 @@ Public Class Form1
             End Select
         Finally
             ' Runs even after a failure, so the status is cleared and the total is always logged.
-            StatusBarPanel1.Text = ""
+            BeginInvoke(New MethodInvoker(Sub() StatusBarPanel1.Text = ""))
             addMsg("DONE! Total files processed: " & countProcessedFiles)
         End Try
 
-        Me.AllowDrop = True
+        ' Drag-drop is registered on the form's thread, which is an STA thread.
+        BeginInvoke(New MethodInvoker(Sub() Me.AllowDrop = True))
     End Sub
 
 
@@ -227,9 +229,9 @@ Public Class Form1
                 countProcessedFiles += 1
                 ' The folder part of the full path, e.g. "C:\Pics\a.jpg" gives "C:\Pics".
                 Dim onlyDir As String = path.FullName.Substring(0, path.FullName.LastIndexOf(IO.Path.DirectorySeparatorChar))
-                StatusBarPanel1.Text = "File#" & countProcessedFiles & _
+                BeginInvoke(New Action(Of String)(Sub(text) StatusBarPanel1.Text = text), "File#" & countProcessedFiles & _
                                        " " & path.Name & _
-                                       " in " & onlyDir
+                                       " in " & onlyDir)
 
                 Dim img As Image
                 ' Each file's errors are caught here, so one bad photo is logged and the batch
@@ -265,8 +267,10 @@ Public Class Form1
                 Return
             End If
             ' The worker is a foreground thread that never exits by itself, so without this abort
-            ' the process would stay alive after the form closes.
+            ' the process would stay alive after the form closes. The join waits for an aborted
+            ' batch to end while the form still has the window that its last messages go to.
             threadWorker.Abort()
+            threadWorker.Join()
         End If
 
     End Sub

@@ -88,19 +88,21 @@ Public Class Form1Tests
     End Sub
 
     ''' <summary>
-    ''' Drops the folder on the form as a drop does (DragOver, then DragDrop), waits until the
-    ''' worker has ended the batch and allows drops again, and returns the log. It waits without
-    ''' painting: the worker appends to the log from its own thread, and under Mono a paint of the
-    ''' log box at the same time can break it.
+    ''' Drops the folder on the form as a drop does (DragOver, then DragDrop), runs the form's
+    ''' messages until the worker has ended the batch and drops are allowed again, and returns the
+    ''' log. A control touched from the worker's thread throws, as drag-drop registration does on
+    ''' Windows.
     ''' </summary>
     Private Shared Function DropFolder(ByVal form As Form1, ByVal folder As String) As String
         Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {folder}), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         GetType(Form).GetMethod("OnDragOver", flags).Invoke(form, New Object() {e})
         Assert.Equal(DragDropEffects.Move, e.Effect)
         GetType(Form).GetMethod("OnDragDrop", flags).Invoke(form, New Object() {e})
         Dim deadline As Date = Date.Now.AddSeconds(30)
         While Not form.AllowDrop AndAlso Date.Now < deadline
+            Application.DoEvents()
             Thread.Sleep(20)
         End While
         Return Find(Of TextBox)(form, "txtLog").Text
@@ -138,7 +140,10 @@ Public Class Form1Tests
         File.WriteAllText(Path.Combine(folder, "broken.jpg"), "no photo")
         File.Copy(Photo, Path.Combine(folder, "z.jpg"))
         Dim log As String = Nothing
-        WithForm(Sub(form) log = DropFolder(form, folder))
+        WithForm(Sub(form)
+                     DropFolder(form, folder)
+                     log = DropFolder(form, folder) ' again, once the first batch is done
+                 End Sub)
         Assert.Contains("ERROR processing " & Path.Combine(folder, "broken.jpg") & ": ", log)
         Assert.EndsWith("DONE! Total files processed: 2" & ControlChars.CrLf, log)
         Assert.Equal(New String() {"z.resized.jpg"}, Directory.GetFiles(Path.Combine(folder, "resized.dir")).Select(AddressOf Path.GetFileName).ToArray())
