@@ -261,7 +261,8 @@ Public Class Form1
 
         If Not threadWorker Is Nothing Then
             '... Still processing
-            If threadWorker.ThreadState <> System.Threading.ThreadState.Stopped AndAlso _
+            ' Drops stay off while a batch runs.
+            If Not Me.AllowDrop AndAlso _
                MessageBox.Show("Still process. Exit?", "Exit?", MessageBoxButtons.YesNo) <> DialogResult.Yes Then
                 e.Cancel = True
                 Return
