@@ -85,8 +85,8 @@ Public Class Form1
         Dim i As Integer
 
         'Fill language selector
-        For i = 0 To StringTable.a.Length - 1
-            languageComboBox.Items.Add(StringTable.a(i)(0))
+        For i = 0 To StringTable.Languages.Length - 1
+            languageComboBox.Items.Add(StringTable.Languages(i)(0))
         Next
 
         ' read settings from Registry
@@ -278,10 +278,10 @@ Public Class Form1
 
     Private Sub cboLanguage_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles languageComboBox.SelectedIndexChanged
         Dim i As Integer
-        For i = 0 To StringTable.a.Length - 1
-            If StringTable.a(i)(0) = languageComboBox.Text Then
+        For i = 0 To StringTable.Languages.Length - 1
+            If StringTable.Languages(i)(0) = languageComboBox.Text Then
 
-                Dim texts As String() = StringTable.a(i)
+                Dim texts As String() = StringTable.Languages(i)
 
                 summaryLabel.Text = texts(1)
                 step1Label.Text = texts(2)

@@ -2,7 +2,7 @@ Public Class StringTable
 
     Public Enum StringIDs
         ''' <summary>
-        ''' Each value indexes into a row of a; ID_Language is the language name itself.
+        ''' Each value indexes into a row of Languages; ID_Language is the language name itself.
         ''' </summary>
         ID_Language = 0
         ID_Summary
@@ -17,7 +17,7 @@ Public Class StringTable
     ''' One row per language. Each row must hold one string per StringIDs member, in enum order, or
     ''' lookups past its end fail.
     ''' </summary>
-    Public Shared a As String()() = _
+    Public Shared Languages As String()() = _
     {New String() {"English", _
         "This program shrinks your photos to reduce the photo sharing upload time.", _
         "Step 1. Select target:", _
