@@ -86,7 +86,7 @@ Public Class Form1
 
         'Fill language selector
         For i = 0 To StringTable.Languages.Length - 1
-            languageComboBox.Items.Add(StringTable.Languages(i)(0))
+            languageComboBox.Items.Add(StringTable.Languages(i)(StringTable.StringIDs.ID_Language))
         Next
 
         ' read settings from Registry
@@ -279,18 +279,19 @@ Public Class Form1
     Private Sub cboLanguage_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles languageComboBox.SelectedIndexChanged
         Dim i As Integer
         For i = 0 To StringTable.Languages.Length - 1
-            If StringTable.Languages(i)(0) = languageComboBox.Text Then
+            If StringTable.Languages(i)(StringTable.StringIDs.ID_Language) = languageComboBox.Text Then
 
                 Dim texts As String() = StringTable.Languages(i)
 
-                summaryLabel.Text = texts(1)
-                step1Label.Text = texts(2)
-                step2Label.Text = texts(3)
-                step3Label.Text = texts(4)
-                donateLinkLabel.Text = texts(5)
-                ' Only the texts(6) part of texts(5) is clickable. Example: "donate" inside
-                ' "Please donate to support Renterio." gives LinkArea(7, 6).
-                donateLinkLabel.LinkArea = New LinkArea(texts(5).IndexOf(texts(6)), texts(6).Length)
+                summaryLabel.Text = texts(StringTable.StringIDs.ID_Summary)
+                step1Label.Text = texts(StringTable.StringIDs.ID_Step1)
+                step2Label.Text = texts(StringTable.StringIDs.ID_Step2)
+                step3Label.Text = texts(StringTable.StringIDs.ID_Step3)
+                donateLinkLabel.Text = texts(StringTable.StringIDs.ID_Donate)
+                ' Only the ID_DonateWord part of the ID_Donate text is clickable. Example: "donate"
+                ' inside "Please donate to support Renterio." gives LinkArea(7, 6).
+                donateLinkLabel.LinkArea = New LinkArea(texts(StringTable.StringIDs.ID_Donate).IndexOf(texts(StringTable.StringIDs.ID_DonateWord)), _
+                                                        texts(StringTable.StringIDs.ID_DonateWord).Length)
             End If
         Next
 
