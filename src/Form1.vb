@@ -276,7 +276,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub cboLanguage_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles languageComboBox.SelectedIndexChanged
+    Private Sub languageComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles languageComboBox.SelectedIndexChanged
         Dim i As Integer
         For i = 0 To StringTable.Languages.Length - 1
             If StringTable.Languages(i)(StringTable.StringIDs.ID_Language) = languageComboBox.Text Then
