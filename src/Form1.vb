@@ -103,7 +103,7 @@ Public Class Form1
                 For i = 0 To targetComboBox.Items.Count - 1
                     ' Matches the text saved by targetComboBox_SelectedIndexChanged, which is the
                     ' item's display text.
-                    If CType(targetComboBox.Items(i), Target).ToString = savedTarget Then
+                    If targetComboBox.Items(i).ToString = savedTarget Then
                         targetComboBox.SelectedIndex = i
                         Exit For
                     End If
